@@ -50,7 +50,6 @@ Namespace Global.System.Data.OleDb
         Public Function Fill(ByVal dataTable As DataTable) As Integer
             Dim sheet = Text.RegularExpressions.Regex.Match(SelectCommandText, "\[(.+)\$\]").Groups(1).Value
             Dim reader = SelectConnection.Reader
-            If reader Is Nothing Then Throw New InvalidOperationException("The connection is not open.")
             reader.Reset()
             Do Until String.Equals(reader.Name, sheet, StringComparison.OrdinalIgnoreCase)
                 If Not reader.NextResult() Then
@@ -62,16 +61,14 @@ Namespace Global.System.Data.OleDb
                     dataTable.Columns.Add(Convert.ToString(reader.GetValue(i)), GetType(Object))
                 Next
             End If
-            Dim count = 0
             Do While reader.Read()
                 Dim row = dataTable.NewRow()
                 For i = 0 To dataTable.Columns.Count - 1
                     row(i) = reader.GetValue(i)
                 Next
                 dataTable.Rows.Add(row)
-                count += 1
             Loop
-            Return count
+            Return dataTable.Rows.Count
         End Function
 
         Public Sub Dispose()
