@@ -122,7 +122,7 @@ Public Class Form1
         ' exported.
         For h = 0 To DTGV1.RowCount - 1
             'hinh anh
-            DUONGHINH.Text = DTGV1(5, h).Value
+            DUONGHINH.Text = Convert.ToString(DTGV1(5, h).Value)
             ms = New IO.MemoryStream
             Bmp = New Bitmap(DUONGHINH.Text)
             Image = Bmp.GetThumbnailImage(60, 60, AbortCallback, System.IntPtr.Zero)
@@ -157,7 +157,9 @@ Public Class Form1
                 n.Paste()
                 Clipboard.Clear()
             End If
+            Image.Dispose()
             Image = Nothing
+            Bmp.Dispose()
             DUONGDAN.Text = ""
             ms.Close()
         Next

@@ -44,10 +44,11 @@ Public Class Form1Tests
     Public Sub LayHinhWritesTheRowsAndPastesThePictures()
         Dim headings = {"STT", "MATK", "TENHANG", "NHOM", "THHIEU", "HINHANH", "SIZE", "LVANG", "TLVANG", "TLSP",
                         "DACHINH", "SIZECHINH", "DAPHU", "SIZEPHU", "TON", "GIAVON", "GIABAN", "GIAKM"}
-        Dim pictures = {IO.Path.Combine(Folder, "a.png"), IO.Path.Combine(Folder, "b.jpg"), IO.Path.Combine(Folder, "none.png")}
+        ' An empty HINHANH cell after a picture gets no paste.
+        Dim pictures = {IO.Path.Combine(Folder, "a.png"), Nothing, IO.Path.Combine(Folder, "b.jpg"), IO.Path.Combine(Folder, "none.png")}
         Call New Bitmap(120, 90).Save(pictures(0), Imaging.ImageFormat.Png)
-        Call New Bitmap(90, 120).Save(pictures(1), Imaging.ImageFormat.Jpeg)
-        Dim rows = Enumerable.Range(0, 3).Select(
+        Call New Bitmap(90, 120).Save(pictures(2), Imaging.ImageFormat.Jpeg)
+        Dim rows = Enumerable.Range(0, 4).Select(
             Function(h) headings.ToDictionary(Function(name) name, Function(name) If(name = "HINHANH", pictures(h), CObj(name & h))))
         Dim output As New IO.StringWriter
         Using form = Show(Workbook("Sheet1", rows))
@@ -58,10 +59,10 @@ Public Class Form1Tests
         Dim lines = output.ToString().Split({Environment.NewLine}, StringSplitOptions.RemoveEmptyEntries)
         Dim expected As New List(Of String) From {"RowHeight 50 ColumnWidth 8"}
         expected.AddRange(headings.Select(Function(name, c) Chr(65 + c) & "1 " & name))
-        For h = 0 To 2
+        For h = 0 To 3
             expected.AddRange(headings.Select(Function(name, c) Chr(65 + c) & (h + 2) & " " & name & h).Where(Function(line) Not line.StartsWith("F")))
         Next
         Assert.Equal(expected, lines.Where(Function(line) Not line.StartsWith("paste")))
-        Assert.Equal({"F2", "F3"}, lines.Where(Function(line) line.StartsWith("paste")).Select(Function(line) line.Split(" "c)(1)))
+        Assert.Equal({"F2", "F4"}, lines.Where(Function(line) line.StartsWith("paste")).Select(Function(line) line.Split(" "c)(1)))
     End Sub
 End Class
