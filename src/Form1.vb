@@ -74,8 +74,6 @@ Public Class Form1
         Dim cellfirst
         Dim Image As System.Drawing.Image
         Dim Bmp As System.Drawing.Bitmap
-        Dim AbortCallback As System.Drawing.Image.GetThumbnailImageAbort
-        Dim ms As System.IO.MemoryStream
         Dim Cot_s
 
         ' From here on a failed call is skipped and the next line runs.
@@ -123,9 +121,8 @@ Public Class Form1
         For h = 0 To DTGV1.RowCount - 1
             'hinh anh
             DUONGHINH.Text = Convert.ToString(DTGV1(5, h).Value)
-            ms = New IO.MemoryStream
             Bmp = New Bitmap(DUONGHINH.Text)
-            Image = Bmp.GetThumbnailImage(60, 60, AbortCallback, System.IntPtr.Zero)
+            Image = Bmp.GetThumbnailImage(60, 60, Nothing, System.IntPtr.Zero)
             ' Sheet row 1 holds the headings, so grid row h goes to sheet row h + 2; for example h
             ' = 0 gives "F2", the HINHANH column.
             Cot_s = "F" & (h + 2)
@@ -161,7 +158,6 @@ Public Class Form1
             Image = Nothing
             Bmp.Dispose()
             DUONGDAN.Text = ""
-            ms.Close()
         Next
         objExcel.Quit()
         System.Runtime.InteropServices.Marshal.ReleaseComObject(objExcel)
