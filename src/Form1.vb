@@ -88,9 +88,7 @@ Public Class Form1
             End If
         End If
         objExcel.Visible = True
-        sh = objExcel.Workbook
         sh = objExcel.Workbooks.ADD
-        n = objExcel.Worksheet
         n = sh.Sheets.Item(1)
         ' At 96 DPI a 60-pixel thumbnail is 45 points tall, which fits inside these 50-point rows.
         objExcel.cells.RowHeight = 50       'do cao dong
@@ -145,7 +143,6 @@ Public Class Form1
             objExcel.ActiveSheet.Cells(h + 2, 18).value = DTGV1.Item(17, h).Value
             ' The picture is pasted only when the file exists; otherwise the F cell stays empty.
             If My.Computer.FileSystem.FileExists(DUONGHINH.Text) Then
-                cellfirst = objExcel.Range
                 cellfirst = n.Range(Cot_s)
                 ' The picture reaches the sheet through the clipboard and a paste into the
                 ' selected F cell, so it lands at that cell's corner.
