@@ -69,7 +69,7 @@ Public Class Form1
         End If
     End Sub
     Private Sub HTOEXCELL()
-        Dim objExcel, sh, n
+        Dim objExcel, objBook, objSheet
         Dim h As Integer
         Dim cellfirst
         Dim Image As System.Drawing.Image
@@ -88,8 +88,8 @@ Public Class Form1
             End If
         End If
         objExcel.Visible = True
-        sh = objExcel.Workbooks.ADD
-        n = sh.Sheets.Item(1)
+        objBook = objExcel.Workbooks.ADD
+        objSheet = objBook.Sheets.Item(1)
         ' At 96 DPI a 60-pixel thumbnail is 45 points tall, which fits inside these 50-point rows.
         objExcel.cells.RowHeight = 50       'do cao dong
         objExcel.cells.ColumnWidth = 8      'do rong cot
@@ -143,12 +143,12 @@ Public Class Form1
             objExcel.ActiveSheet.Cells(h + 2, 18).value = DTGV1.Item(17, h).Value
             ' The picture is pasted only when the file exists; otherwise the F cell stays empty.
             If My.Computer.FileSystem.FileExists(DUONGHINH.Text) Then
-                cellfirst = n.Range(Cot_s)
+                cellfirst = objSheet.Range(Cot_s)
                 ' The picture reaches the sheet through the clipboard and a paste into the
                 ' selected F cell, so it lands at that cell's corner.
                 Clipboard.SetDataObject(Image)
                 cellfirst.Select()
-                n.Paste()
+                objSheet.Paste()
                 Clipboard.Clear()
             End If
             Image.Dispose()
